@@ -176,12 +176,20 @@ Public Class frmTTSSettings
 
     End Sub
 
+    ''' <summary>
+    ''' Mono's Windows Forms lacks Control.LogicalToDeviceUnits, so Load would throw
+    ''' MissingMethodException there. This scales the same way, by the form's current DPI over 96.
+    ''' </summary>
+    Private Shadows Function LogicalToDeviceUnits(ByVal value As Integer) As Integer
+        Return CInt(value * CurrentAutoScaleDimensions.Width / 96)
+    End Function
+
     Private Sub setTrackbarControlHorizontalLocations()
         lblRateSlower.Location = New Point(lblRate.Left + 20, lblRateSlower.Top)
         tbPlaybackRate.Location = New Point(lblRateSlower.Left + lblRateSlower.Width + 5, tbPlaybackRate.Top)
-        ' The rate marker sits 8/20 of the slider width from its left edge; a 420 px slider puts
-        ' it 168 px in.
-        PanelRateTBDefault.Location = New Point((tbPlaybackRate.Left + ((tbPlaybackRate.Width / 20.0) * 8.0)), tbPlaybackRate.Top)
+        ' The rate marker sits 10/20 of the slider width from its left edge, at rate 0; a 420 px
+        ' slider puts it 210 px in.
+        PanelRateTBDefault.Location = New Point((tbPlaybackRate.Left + ((tbPlaybackRate.Width / 20.0) * 10.0)), tbPlaybackRate.Top)
         lblRateDefault.Location = New Point((PanelRateTBDefault.Left - (lblRateDefault.Width / 2)), PanelRateTBDefault.Top - lblRateDefault.Height)
         lblRateFaster.Location = New Point(tbPlaybackRate.Left + tbPlaybackRate.Width + 5, lblRateFaster.Top)
 
@@ -265,12 +273,12 @@ Public Class frmTTSSettings
 
     ''' <summary>
     ''' Toggles on the current height. If the form is taller than the collapsed size (for example
-    ''' 390 + 34 + 35 = 459), it collapses. Otherwise it grows to the silence slider's bottom plus
+    ''' 390 + 34 + 45 = 469), it collapses. Otherwise it grows to the silence slider's bottom plus
     ''' one button height, and Next and Cancel move down to that slider's row.
     ''' </summary>
     Private Sub btnAdvanced_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnAdvanced.Click
-        If Me.Height > btnAdvanced.Location.Y + btnAdvanced.Height + 35 Then
-            Me.Height = btnAdvanced.Location.Y + btnAdvanced.Height + 35
+        If Me.Height > btnAdvanced.Location.Y + btnAdvanced.Height + LogicalToDeviceUnits(45) Then
+            Me.Height = btnAdvanced.Location.Y + btnAdvanced.Height + LogicalToDeviceUnits(45)
             btnNext.Location = New Point(btnNext.Location.X, btnAdvanced.Location.Y)
             btnCancel.Location = New Point(btnCancel.Location.X, btnAdvanced.Location.Y)
         Else
