@@ -43,7 +43,7 @@ Namespace Pridelio.Speech
 
         Private Sub Play(ByVal text As String, ByVal progress As SpeechProgressHandler, ByVal completed As SpeechCompletedHandler)
             Using device As New SoundDevice(Path.Combine(Path.GetTempPath(), "TextToSpeech.wav"), stopRequest)
-                For Each sentence As String In Regex.Split(text.Trim(), "(?<=[.!?])\s+")
+                For Each sentence As String In Regex.Split(text, "(?<=[.!?])\s+").Where(Function(part) part.Trim() <> "")
                     If stopRequest.WaitOne(0) Then Exit For
                     progress(New SpeechProgressEventArgs())
                     Dim wav As Byte() = Speak(sentence)
