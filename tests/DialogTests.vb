@@ -62,9 +62,9 @@ Public Class DialogTests
             dialog.CultureChanged("xx")
             Assert.Equal("Weiter", Find(Of Button)(dialog, "btnNext").Text)
             Assert.Equal("Cancel", Find(Of Button)(dialog, "btnCancel").Text)
-            Assert.Equal("Open text file...", Find(Of Button)(dialog, "btnOpen").Text)
-            Assert.Equal("Speech rate", Find(Of Label)(dialog, "lblRate").Text)
             Dim openButton As Button = Find(Of Button)(dialog, "btnOpen")
+            Assert.Equal("Open text file...", openButton.Text)
+            Assert.Equal("Speech rate", Find(Of Label)(dialog, "lblRate").Text)
             Assert.Equal(openButton.Right + 5, Find(Of Button)(dialog, "btnPaste").Left)
             dialog.Close()
         Finally
