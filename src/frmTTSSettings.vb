@@ -401,7 +401,7 @@ Public Class frmTTSSettings
         'Beep and silence added for v3
         chkAddBeep.Enabled = True
         chkTTSSilence.Enabled = True
-        tbSilenceRatio.Enabled = True
+        tbSilenceRatio.Enabled = chkTTSSilence.Checked
 
     End Sub
 
@@ -469,8 +469,8 @@ Public Class frmTTSSettings
         Dim sr As StreamReader
 
         fd.Filter = LOCAL.GetString("dlgTextFiles", "Text files") & "|*.txt;*.stxt"
-        ' A selected shortcut is returned as the .lnk file itself, not its target.
-        fd.DereferenceLinks = False
+        ' A selected shortcut is returned as its target, so the target's text is read.
+        fd.DereferenceLinks = True
         fd.InitialDirectory = filestring
         fd.Title = LOCAL.GetString("TTS_SELECT_TEXT_FILE", "Select text file for speech")
         ' Several files can be selected, but only FileName, the first one, is read.
@@ -479,7 +479,7 @@ Public Class frmTTSSettings
         If fd.ShowDialog() = DialogResult.OK Then
 
             ' Peek makes the reader look for a byte order mark. If CurrentEncoding is still this
-            ' BOM-less UTF-8 instance, no mark was found and the file is reopened as UTF-7. A file
+            ' BOM-less UTF-8 instance, no mark was found and the file is reopened as UTF-8. A file
             ' with a UTF-8 or UTF-16 mark is read in the detected encoding.
             Dim UTF8 As UTF8Encoding = New UTF8Encoding(False)
             sr = New StreamReader(fd.FileName, UTF8)
@@ -487,7 +487,7 @@ Public Class frmTTSSettings
 
             If sr.CurrentEncoding.Equals(UTF8) Then
                 sr.Close()
-                sr = New StreamReader(fd.FileName, Encoding.UTF7)
+                sr = New StreamReader(fd.FileName, UTF8)
             Else
                 Console.WriteLine("BOM detected")
             End If
@@ -534,7 +534,7 @@ Public Class frmTTSSettings
                         Dim carretLocation As Integer = tbText.SelectionStart
 
                         tbText.Text = tbText.Text.Insert(carretLocation, clipboardText)
-                        tbText.SelectionStart += clipboardText.Length
+                        tbText.SelectionStart = carretLocation + clipboardText.Length
 
                     Case Else
                         'Do nothing.

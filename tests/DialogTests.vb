@@ -88,6 +88,26 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub OpenReadsATextFileWithoutAByteOrderMarkAsUtf8()
+        Dim textFile As String = Path.Combine(Path.GetTempPath(), "Speech text.txt")
+        File.WriteAllText(textFile, "1+1=2, C++ und Grüße.", New System.Text.UTF8Encoding(False))
+        Dim dialog As frmTTSSettings = Open(New TTSSetting())
+        ' Enters the path in the file dialog once it is up, and accepts it.
+        Dim answer As New Windows.Forms.Timer With {.Interval = 500}
+        AddHandler answer.Tick, Sub()
+                                    answer.Stop()
+                                    Dim fileDialog As Form = Application.OpenForms(Application.OpenForms.Count - 1)
+                                    fileDialog.Controls.OfType(Of ComboBox)().First(Function(box) box.DropDownStyle = ComboBoxStyle.DropDown).Text = textFile
+                                    fileDialog.AcceptButton.PerformClick()
+                                End Sub
+        answer.Start()
+
+        Find(Of Button)(dialog, "btnOpen").PerformClick()
+        Assert.Equal("1+1=2, C++ und Grüße.", Find(Of RichTextBox)(dialog, "tbText").Text)
+        dialog.Close()
+    End Sub
+
+    <Fact>
     Public Sub PreviewPlaysToItsEndThenGivesTheControlsBack()
         Dim dialog As frmTTSSettings = Open(New TTSSetting With {.Text = "One sentence. And another.", .Silence = True})
         Dim play As Button = Find(Of Button)(dialog, "btnPlay")
