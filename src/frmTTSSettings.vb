@@ -465,13 +465,12 @@ Public Class frmTTSSettings
 
         ' fileOpenPath only sets the starting folder.
         Dim fd As OpenFileDialog = New OpenFileDialog()
-        Dim filestring As String = fileOpenPath
         Dim sr As StreamReader
 
         fd.Filter = LOCAL.GetString("dlgTextFiles", "Text files") & "|*.txt;*.stxt"
         ' A selected shortcut is returned as its target, so the target's text is read.
         fd.DereferenceLinks = True
-        fd.InitialDirectory = filestring
+        fd.InitialDirectory = fileOpenPath
         fd.Title = LOCAL.GetString("TTS_SELECT_TEXT_FILE", "Select text file for speech")
         ' Several files can be selected, but only FileName, the first one, is read.
         fd.Multiselect = True
