@@ -564,7 +564,7 @@ Public Class frmTTSSettings
     ''' raises this handler again, and that second pass only refreshes the percentage in the check
     ''' box text.
     ''' </summary>
-    Private Sub tbSilenceLength_ValueChanged(sender As Object, e As EventArgs) Handles tbSilenceRatio.ValueChanged
+    Private Sub tbSilenceRatio_ValueChanged(sender As Object, e As EventArgs) Handles tbSilenceRatio.ValueChanged
         If tbSilenceRatio.Value Mod tbSilenceRatio.SmallChange = 0 Then
             'Do nothing.
         Else
@@ -583,7 +583,7 @@ Public Class frmTTSSettings
     ''' <summary>
     ''' The slider is usable only while silence is on, and the percentage is shown only then.
     ''' </summary>
-    Private Sub chkAddSilence_CheckedChanged(sender As Object, e As EventArgs) Handles chkTTSSilence.CheckedChanged
+    Private Sub chkTTSSilence_CheckedChanged(sender As Object, e As EventArgs) Handles chkTTSSilence.CheckedChanged
         tbSilenceRatio.Enabled = chkTTSSilence.Checked
         If tbSilenceRatio.Enabled Then
             chkTTSSilence.Text = LOCAL.GetString("PREFS_SETTINGS_TTS_SILENCE", "Add silence after each sentence") & " (" & tbSilenceRatio.Value & "%)"
